@@ -229,9 +229,9 @@ Public Class Currencyview
         ' The master page is assigned before the content template is added to fill it.
         ctrl.MasterPageFile = "masterpage.master"
         Me.InitializeCulture()
-        ' "Content" must match a ContentPlaceHolder ID in masterpage.master, or the page fails to
+        ' "body" must match a ContentPlaceHolder ID in masterpage.master, or the page fails to
         ' load.
-        Me.AddContentTemplate("Content", New System.Web.UI.CompiledTemplateBuilder(New System.Web.UI.BuildTemplateMethod(AddressOf BuildControlContent)))
+        Me.AddContentTemplate("body", New System.Web.UI.CompiledTemplateBuilder(New System.Web.UI.BuildTemplateMethod(AddressOf BuildControlContent)))
         Dim parser As System.Web.UI.IParserAccessor = ctrl
         parser.AddParsedSubObject(New System.Web.UI.LiteralControl(vbCrLf))
     End Sub
