@@ -35,7 +35,7 @@ http {
 CONF
 nginx -c "$run/nginx.conf"
 for i in $(seq 60); do
-  curl -s -o /dev/null "http://127.0.0.1:8080/admin/Currencyview.aspx" && break
+  curl -sf -o /dev/null "http://127.0.0.1:8080/admin/Currencyview.aspx" && break
   sleep 1
 done
 echo "Site: http://127.0.0.1:8080/admin/Currencyview.aspx?ISO_Name=USD"

@@ -36,14 +36,6 @@ Public Class ViewTests
     End Sub
 
     <Fact>
-    Public Sub CurrencyPrintExportHasNoLinksOrScripts()
-        Dim Html = GetPage("Currencyview.aspx?ISO_Name=TSD&export=print")
-        Assert.Contains("<div>Test Dollar</div>", Html)
-        Assert.DoesNotContain("<a ", Html)
-        Assert.DoesNotContain("<script", Html)
-    End Sub
-
-    <Fact>
     Public Sub CurrencyExcelExportIsAnAttachment()
         Dim Client As New WebClient With {.Encoding = Text.Encoding.UTF8}
         Assert.Contains("<div>Test Dollar</div>", GetPage("Currencyview.aspx?ISO_Name=TSD&export=excel", Client))
@@ -52,9 +44,34 @@ Public Class ViewTests
     End Sub
 
     <Fact>
-    Public Sub CurrencyUnknownKeyShowsMessage()
-        Dim Html = GetPage("Currencyview.aspx?ISO_Name=ZZZ")
+    Public Sub ClientCompanyViewWithoutRightsHasOnlyTheBackLink()
+        Dim Html = GetPage("ClientCompanyview.aspx?ClientID=91&CompanyID=92")
+        Assert.Contains("View&nbsp;TABLE:&nbsp;ClientCompany", Html)
+        Assert.Contains("<div>91</div>", Html)
+        Assert.Contains("<div>92</div>", Html)
+        Assert.Contains("<a href=""ClientCompanylist.aspx"">Back to List</a>", Html)
+        Assert.DoesNotContain("ClientCompanyadd.aspx", Html)
+        Assert.DoesNotContain("ClientCompanyedit.aspx", Html)
+        Assert.DoesNotContain("ClientCompanydelete.aspx", Html)
+        Assert.Contains("ClientCompanyview.aspx?ClientID=91&CompanyID=92&amp;export=print", Html)
+    End Sub
+
+    <Theory>
+    <InlineData("Currencyview.aspx?ISO_Name=TSD&export=print", "<div>Test Dollar</div>")>
+    <InlineData("ClientCompanyview.aspx?ClientID=91&CompanyID=92&export=print", "<div>92</div>")>
+    Public Sub PrintExportHasNoLinksOrScripts(ByVal Url As String, ByVal Value As String)
+        Dim Html = GetPage(Url)
+        Assert.Contains(Value, Html)
+        Assert.DoesNotContain("<a ", Html)
+        Assert.DoesNotContain("<script", Html)
+    End Sub
+
+    <Theory>
+    <InlineData("Currencyview.aspx?ISO_Name=ZZZ", "<div>ZZZ</div>")>
+    <InlineData("ClientCompanyview.aspx?ClientID=91", "<div>91</div>")>
+    Public Sub UnknownOrMissingKeyShowsMessage(ByVal Url As String, ByVal Value As String)
+        Dim Html = GetPage(Url)
         Assert.Contains("No records found", Html)
-        Assert.DoesNotContain("<div>ZZZ</div>", Html)
+        Assert.DoesNotContain(Value, Html)
     End Sub
 End Class

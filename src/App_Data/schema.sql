@@ -22,3 +22,10 @@ CREATE TABLE IF NOT EXISTS permissions (
   rights INT NOT NULL,
   PRIMARY KEY (user_name, table_name)
 );
+
+CREATE TABLE IF NOT EXISTS ClientCompany (
+  ClientID INT NOT NULL,
+  CompanyID INT NOT NULL,
+  Date_Add DATETIME,
+  PRIMARY KEY (ClientID, CompanyID)
+);
