@@ -11,7 +11,7 @@ dotnet build "$root/src/App.vbproj" -nologo -v q
 [ -f "$run/mono.pid" ] && kill "$(cat "$run/mono.pid")" 2>/dev/null || true
 [ -f "$run/nginx.pid" ] && kill "$(cat "$run/nginx.pid")" 2>/dev/null || true
 sleep 1
-PATH="$root/stubs:$PATH" MONO_IOMAP=all nohup fastcgi-mono-server4 /applications=/:"$root/src" \
+PATH="$root/stubs:$PATH" nohup fastcgi-mono-server4 /applications=/:"$root/src" \
   /socket=tcp:127.0.0.1:9000 > "$run/mono.log" 2>&1 &
 echo $! > "$run/mono.pid"
 cat > "$run/nginx.conf" <<CONF
