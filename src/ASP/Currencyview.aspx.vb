@@ -6,7 +6,7 @@ Public Class Currencyview
 
     Private Shared initialized As Boolean
     Private Shared stringResource As Object
-    Private Shared fileDependencies As Object
+    Private Shared wrappedFileDependencies As Object
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Public Sub New()
@@ -24,7 +24,7 @@ Public Class Currencyview
             dependencies(3) = "~/admin/masterpage.master"
             dependencies(4) = "~/admin/masterpage.master.vb"
             dependencies(5) = "~/admin/Currencyview.aspx.vb"
-            fileDependencies = Me.GetWrappedFileDependencies(dependencies)
+            wrappedFileDependencies = Me.GetWrappedFileDependencies(dependencies)
             initialized = True
         End If
         ' ScriptTimeout is in seconds and is set again on every new instance, not only on the
@@ -243,7 +243,7 @@ Public Class Currencyview
         ' RenderContent writes markup blocks from that resource by offset and length.
         Me.SetStringResourcePointer(stringResource, 0)
         BuildControlTree(Me)
-        Me.AddWrappedFileDependencies(fileDependencies)
+        Me.AddWrappedFileDependencies(wrappedFileDependencies)
     End Sub
 
     <System.Diagnostics.DebuggerNonUserCode()> _
